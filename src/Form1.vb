@@ -58,7 +58,7 @@ Public Class Form1
 
             ' Returns at once; transfer errors reach UploadFileCompleted, not the Catch below,
             ' which only sees setup failures.
-            webClient1.UploadFileAsync(u, tmpFile)
+            webClient1.UploadFileAsync(u, Nothing, tmpFile, tmpFile)
 
         Catch ex As Exception
             txtTest1.Text = ex.Message
@@ -70,6 +70,7 @@ Public Class Form1
     ''' directly.
     ''' </summary>
     Private Sub webClient1_UploadFileCompleted(sender As Object, e As UploadFileCompletedEventArgs) Handles webClient1.UploadFileCompleted
+        File.Delete(e.UserState)
         If e.Error IsNot Nothing Then
             txtTest1.Text = e.Error.Message
         Else
@@ -119,13 +120,14 @@ Public Class Form1
             fsok.Close()
             fsok.Dispose()
 
-            webClient2.UploadFileAsync(u, tmpFile)
+            webClient2.UploadFileAsync(u, Nothing, tmpFile, tmpFile)
         Catch ex As Exception
             txtTest2.Text = ex.Message
         End Try
     End Sub
 
     Private Sub webClient2_UploadFileCompleted(sender As Object, e As UploadFileCompletedEventArgs) Handles webClient2.UploadFileCompleted
+        File.Delete(e.UserState)
         If e.Error IsNot Nothing Then
             txtTest2.Text = e.Error.Message
         Else
@@ -187,6 +189,7 @@ Public Class Form1
             ' mark is not sent.
             b = System.Text.Encoding.UTF8.GetBytes(srok.ReadToEnd)
             srok.Close()
+            File.Delete(tmpFile)
 
             ' The length must be set before the request stream is opened.
             fwq.ContentLength = b.Length
