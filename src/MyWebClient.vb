@@ -1,6 +1,5 @@
 Imports System
 Imports System.Net
-Imports System.Net.FtpWebRequest
 
 ''' <summary>
 ''' WebClient whose every request runs in passive FTP mode.
